@@ -28,6 +28,10 @@ Public Class Form1
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If refflat Is Nothing OrElse refflat.Length = 0 Then
+            Label4.Text = "Load a refFlat file first."
+            Exit Sub
+        End If
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Counts start at zero on every click, and all selected files add into the same array.
             Dim rc() As Integer = New Integer(refflatN) {}, len() As Integer = New Integer(refflatN) {}
@@ -36,69 +40,74 @@ Public Class Form1
 
             Dim j As Integer
             For j = 0 To OpenFileDialog1.FileNames.Count - 1
-                Dim fs As New IO.FileStream(OpenFileDialog1.FileNames(j), IO.FileMode.Open)
+                Dim fs As New IO.FileStream(OpenFileDialog1.FileNames(j), IO.FileMode.Open, IO.FileAccess.Read)
                 Dim sr As New IO.StreamReader(fs)
-                Dim i As Integer, bCount As Integer, subCount As Integer
-                i = 0
-                bCount = 0
-                subCount = 0
+                Try
+                    Dim i As Integer, bCount As Integer, subCount As Integer
+                    i = 0
+                    bCount = 0
+                    subCount = 0
 
-                While Not sr.EndOfStream
-                    Dim line As String, line2() As String
-                    line = sr.ReadLine()
-                    ' Each record spans two lines: the first is skipped, and the second is split
-                    ' on tabs with its second field holding the reference ID.
-                    line2 = sr.ReadLine.Split(vbTab)
-                    i = i + 1
-                    subCount = subCount + 1
-                    Dim ID As String, p As Integer
-                    Dim low As Integer, up As Integer, m As Integer
+                    While Not sr.EndOfStream
+                        Dim line As String, line2() As String
+                        line = sr.ReadLine()
+                        ' Each record spans two lines: the first is skipped, and the second is split
+                        ' on tabs with its second field holding the reference ID. A last line without
+                        ' its second line ends the file.
+                        If sr.EndOfStream Then Exit While
+                        line2 = sr.ReadLine.Split(vbTab)
+                        i = i + 1
+                        subCount = subCount + 1
+                        Dim ID As String, p As Integer
+                        Dim low As Integer, up As Integer, m As Integer
 
-                    Dim hit As Integer
-                    p = line2(1).IndexOf(" ")
-                    ' The ID is cut at the first space only if that space is at index 2 or later.
-                    ' Otherwise the whole field is used.
-                    If p > 1 Then
-                        ID = VBLeft(line2(1), p)
-                    Else
-                        ID = line2(1)
-                    End If
-
-                    'Search  -- but the refflat need to be presorted!
-                    low = refflatN
-                    up = 0
-                    Do
-                        ' The result of / is rounded back to Integer. For example, low = 100 and
-                        ' up = 0 give hit = 50.
-                        hit = (low + up) / 2
-                        If ID > refflat(hit).name Then
-                            up = hit
+                        Dim hit As Integer
+                        p = line2(1).IndexOf(" ")
+                        ' The ID is cut at the first space only if that space is at index 2 or later.
+                        ' Otherwise the whole field is used.
+                        If p > 1 Then
+                            ID = VBLeft(line2(1), p)
                         Else
-                            low = hit
+                            ID = line2(1)
                         End If
-                    Loop While low - up >= 8
 
-                    Dim i2 As Integer
-                    ' Only the first matching transcript gets the read. IDs not found still count
-                    ' in i but not in bCount.
-                    For i2 = up To low
-                        If ID = refflat(i2).name Then
-                            rc(i2) += 1
-                            bCount = bCount + 1
-                            Exit For
+                        'Search  -- but the refflat need to be presorted!
+                        low = refflatN
+                        up = 0
+                        Do
+                            ' The result of / is rounded back to Integer. For example, low = 100 and
+                            ' up = 0 give hit = 50.
+                            hit = (low + up) / 2
+                            If ID > refflat(hit).name Then
+                                up = hit
+                            Else
+                                low = hit
+                            End If
+                        Loop While low - up >= 8
+
+                        Dim i2 As Integer
+                        ' Only the first matching transcript gets the read. IDs not found still count
+                        ' in i but not in bCount.
+                        For i2 = up To low
+                            If ID = refflat(i2).name Then
+                                rc(i2) += 1
+                                bCount = bCount + 1
+                                Exit For
+                            End If
+                        Next
+
+                        ' Progress is shown every 100000 records, and DoEvents keeps the form
+                        ' responsive during long files.
+                        If subCount = 100000 Then
+                            subCount = 0
+                            Label4.Text = "File #" & (j + 1).ToString & ": " & i.ToString + " reads processed. " + bCount.ToString + " assigned."
+                            Application.DoEvents()
                         End If
-                    Next
-
-                    ' Progress is shown every 100000 records, and DoEvents keeps the form
-                    ' responsive during long files.
-                    If subCount = 100000 Then
-                        subCount = 0
-                        Label4.Text = "File #" & (j + 1).ToString & ": " & i.ToString + " reads processed. " + bCount.ToString + " assigned."
-                        Application.DoEvents()
-                    End If
-                End While
-                sr.Close()
-                fs.Close()
+                    End While
+                Finally
+                    sr.Close()
+                    fs.Close()
+                End Try
             Next
 
             Dim sb As New System.Text.StringBuilder(1000000)

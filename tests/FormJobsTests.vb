@@ -84,6 +84,13 @@ Public Class FormJobsTests
     Public Sub LoadFANSeCountsFilesTogetherAndMergesIsoforms()
         ' The tables are written with "." as decimal point whatever the user's culture.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        ' Before a refFlat is loaded, the button asks for one and opens no file.
+        Using early As New Form1
+            early.Show()
+            early.OpenFileDialog1.FileName = MakeFANSe("early.fanse", "NM_000010")
+            ClickThroughDialog(early.Button2, True)
+            Assert.Equal("Load a refFlat file first.", early.Label4.Text)
+        End Using
         Using form As Form1 = ShowFormWithRefFlat()
             Dim a As String = MakeFANSe("a.fanse", "NM_000010 Homo sapiens A, variant 1", "NM_000011")
             Dim b As String = MakeFANSe("b.fanse", "NR_000001", "NM_999999")
