@@ -59,9 +59,9 @@ Public Class Form1
                         i = i + 1
                         subCount = subCount + 1
                         Dim ID As String, p As Integer
-                        Dim low As Integer, up As Integer, m As Integer
+                        Dim lower As Integer, upper As Integer, m As Integer
 
-                        Dim hit As Integer
+                        Dim middle As Integer
                         p = line2(1).IndexOf(" ")
                         ' The ID is cut at the first space only if that space is at index 2 or later.
                         ' Otherwise the whole field is used.
@@ -72,23 +72,23 @@ Public Class Form1
                         End If
 
                         'Search  -- but the refflat need to be presorted!
-                        low = refflatN
-                        up = 0
+                        upper = refflatN
+                        lower = 0
                         Do
-                            ' The result of / is rounded back to Integer. For example, low = 100 and
-                            ' up = 0 give hit = 50.
-                            hit = (low + up) / 2
-                            If ID > refflat(hit).name Then
-                                up = hit
+                            ' The result of / is rounded back to Integer. For example, upper = 100 and
+                            ' lower = 0 give middle = 50.
+                            middle = (upper + lower) / 2
+                            If ID > refflat(middle).name Then
+                                lower = middle
                             Else
-                                low = hit
+                                upper = middle
                             End If
-                        Loop While low - up >= 8
+                        Loop While upper - lower >= 8
 
                         Dim i2 As Integer
                         ' Only the first matching transcript gets the read. IDs not found still count
                         ' in i but not in bCount.
-                        For i2 = up To low
+                        For i2 = lower To upper
                             If ID = refflat(i2).name Then
                                 rc(i2) += 1
                                 bCount = bCount + 1
