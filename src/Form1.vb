@@ -49,8 +49,8 @@ Public Class Form1
                     subCount = 0
 
                     While Not sr.EndOfStream
-                        Dim line As String, line2() As String
-                        line = sr.ReadLine()
+                        Dim line2() As String
+                        sr.ReadLine()
                         ' Each record spans two lines: the first is skipped, and the second is split
                         ' on tabs with its second field holding the reference ID. A last line without
                         ' its second line ends the file.
@@ -59,7 +59,7 @@ Public Class Form1
                         i = i + 1
                         subCount = subCount + 1
                         Dim ID As String, p As Integer
-                        Dim lower As Integer, upper As Integer, m As Integer
+                        Dim lower As Integer, upper As Integer
 
                         Dim middle As Integer
                         p = line2(1).IndexOf(" ")
