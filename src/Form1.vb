@@ -128,7 +128,7 @@ Public Class Form1
                     Dim rpkm As Single
                     ' For example, 50 reads, 1,000,000 total and 2,000 bases give 50 / 1e6 / 2000
                     ' * 1e9 = 25.
-                    rpkm = rc(i1) / totalRC / exonL * CDbl(1000000000)  'Exon length
+                    rpkm = rc(i1) / totalRC / exonL * 1000000000  'Exon length
                     sb.Append(vbTab + rpkm.ToString)
                 End If
                 sb.AppendLine()
@@ -175,7 +175,7 @@ Public Class Form1
                     Next
                     d(nMerged).len = mlen
                     d(nMerged).rc = mrc
-                    d(nMerged).rpkm = mrc / totalRC / mlen * CDbl(1000000000)
+                    d(nMerged).rpkm = mrc / totalRC / mlen * 1000000000
                 End If
             Next
 
