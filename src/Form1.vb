@@ -138,9 +138,9 @@ Public Class Form1
 
             'Merge isoforms
 
-            Dim merged(refflatN) As Boolean, nMerged As Integer, d As mergedStru() = New mergedStru(refflatN) {}
+            Dim merged(refflatN) As Boolean, nMerged As Integer, genes As mergedStru() = New mergedStru(refflatN) {}
             Dim i3 As Integer
-            ' Starting at -1 makes the first gene index 0. The array d is sized for the case where
+            ' Starting at -1 makes the first gene index 0. The array genes is sized for the case where
             ' nothing merges.
             nMerged = -1
             For i3 = 0 To refflatN
@@ -149,14 +149,14 @@ Public Class Form1
                     merged(i3) = True
                     Dim geneName As String
                     geneName = refflat(i3).geneName
-                    d(nMerged).GeneName = geneName
-                    d(nMerged).ID = refflat(i3).name
-                    d(nMerged).txStart = refflat(i3).txStart
-                    d(nMerged).txEnd = refflat(i3).txEnd
-                    d(nMerged).tlStart = refflat(i3).cdsStart
-                    d(nMerged).tlEnd = refflat(i3).cdsEnd
-                    d(nMerged).chromosome = refflat(i3).chr
-                    d(nMerged).strand = refflat(i3).strand
+                    genes(nMerged).GeneName = geneName
+                    genes(nMerged).ID = refflat(i3).name
+                    genes(nMerged).txStart = refflat(i3).txStart
+                    genes(nMerged).txEnd = refflat(i3).txEnd
+                    genes(nMerged).tlStart = refflat(i3).cdsStart
+                    genes(nMerged).tlEnd = refflat(i3).cdsEnd
+                    genes(nMerged).chromosome = refflat(i3).chr
+                    genes(nMerged).strand = refflat(i3).strand
                     Dim mlen As Integer, mrc As Integer
                     mlen = len(i3)
                     mrc = rc(i3)
@@ -169,20 +169,20 @@ Public Class Form1
                             ' A strict < keeps the earlier ID when lengths tie.
                             If mlen < len(j) Then
                                 mlen = len(j)
-                                d(nMerged).ID = refflat(j).name
+                                genes(nMerged).ID = refflat(j).name
                             End If
                         End If
                     Next
-                    d(nMerged).len = mlen
-                    d(nMerged).rc = mrc
-                    d(nMerged).rpkm = mrc / totalRC / mlen * 1000000000
+                    genes(nMerged).len = mlen
+                    genes(nMerged).rc = mrc
+                    genes(nMerged).rpkm = mrc / totalRC / mlen * 1000000000
                 End If
             Next
 
             sb = New System.Text.StringBuilder(10000000)
             sb.AppendLine("GeneName" & vbTab & "RefSeqID" & vbTab & "Length" & vbTab & "Read count" & vbTab & "rpkM" & vbTab & "chromosome" & vbTab & "strand" & " " & vbTab & "txStart" & vbTab & "txEnd")
             For i3 = 0 To nMerged
-                sb.AppendLine(d(i3).GeneName & vbTab & d(i3).ID & vbTab & d(i3).len.ToString & vbTab & d(i3).rc.ToString & vbTab & d(i3).rpkm.ToString & vbTab & d(i3).chromosome & vbTab & d(i3).strand & vbTab & d(i3).txStart.ToString & vbTab & d(i3).txEnd.ToString)
+                sb.AppendLine(genes(i3).GeneName & vbTab & genes(i3).ID & vbTab & genes(i3).len.ToString & vbTab & genes(i3).rc.ToString & vbTab & genes(i3).rpkm.ToString & vbTab & genes(i3).chromosome & vbTab & genes(i3).strand & vbTab & genes(i3).txStart.ToString & vbTab & genes(i3).txEnd.ToString)
             Next
             TextBox2.Text = sb.ToString
             If CheckBox1.Checked Then
